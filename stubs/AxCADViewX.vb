@@ -195,8 +195,9 @@ Namespace AxCADViewLib
 			ViewArea = Rectangle.FromLTRB(0, If(toolBar.Visible, toolBar.Bottom, 0), ClientSize.Width, If(layoutsBar.Visible, layoutsBar.Top, ClientSize.Height))
 		End Function
 
-		''' <summary>The view that centres the drawing or picture in Area at the largest scale that fits.</summary>
+		''' <summary>The view that centres the drawing or picture in Area, less a margin, at the largest scale that fits.</summary>
 		Private Function FitView(ByVal Area As Rectangle) As Double()
+			Area.Inflate(-5, -5)
 			Dim r As CADViewLib.Rect3D = DXFImage.Extents
 			If picture IsNot Nothing Then r = New CADViewLib.Rect3D With {.Right = picture.Width, .Top = picture.Height}
 			Dim s As Double = Math.Min(Area.Width / Math.Max(r.Right - r.Left, 0.000001), Area.Height / Math.Max(r.Top - r.Bottom, 0.000001))
