@@ -233,7 +233,7 @@ Namespace AxCADViewLib
 		End Sub
 
 		Private Sub ShowOptionsDialog()
-			Using d As New Form With {.Text = "Options", .FormBorderStyle = FormBorderStyle.FixedDialog, .ClientSize = New Size(220, 130)}
+			Using d As New Form With {.Text = "Options", .FormBorderStyle = FormBorderStyle.FixedDialog, .StartPosition = FormStartPosition.CenterParent, .ClientSize = New Size(220, 130)}
 				Dim boxes() As CheckBox = {New CheckBox With {.Text = "Toolbar", .Checked = ToolBarVisible}, New CheckBox With {.Text = "Layouts bar", .Checked = LayoutsBarVisible}, New CheckBox With {.Text = "Without border", .Checked = IsWithoutBorder}}
 				For i As Integer = 0 To 2
 					boxes(i).SetBounds(10, 10 + 25 * i, 200, 22)
