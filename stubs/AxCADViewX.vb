@@ -128,8 +128,7 @@ Namespace AxCADViewLib
 			End If
 			m_FileName = FileName
 			previousViews.Clear()
-			view = FitView(ViewArea())
-			Invalidate()
+			RefreshAfterRotate()
 			RaiseEvent OnAfterLoad(Me, EventArgs.Empty)
 		End Sub
 
@@ -160,8 +159,7 @@ Namespace AxCADViewLib
 					Zoom(0.5)
 				Case CADViewLib.TxToolButton.tbFit
 					previousViews.Push(view)
-					view = FitView(ViewArea())
-					Invalidate()
+					RefreshAfterRotate()
 				Case CADViewLib.TxToolButton.tbShowOptionsDialog
 					ShowOptionsDialog()
 			End Select
@@ -181,6 +179,7 @@ Namespace AxCADViewLib
 			Invalidate()
 		End Sub
 
+		''' <summary>Fits the view to the drawing's extents as they stand now, and repaints.</summary>
 		Public Sub RefreshAfterRotate()
 			view = FitView(ViewArea())
 			Invalidate()

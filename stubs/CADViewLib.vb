@@ -68,13 +68,15 @@ Namespace CADViewLib
 		''' <summary>The width of the extents, -1 when there are no lines.</summary>
 		Public ReadOnly Property AbsWidth() As Double
 			Get
-				AbsWidth = If(Lines.Count = 0, -1, Extents.Right - Extents.Left)
+				Dim r As Rect3D = Extents
+				AbsWidth = If(Lines.Count = 0, -1, r.Right - r.Left)
 			End Get
 		End Property
 
 		Public ReadOnly Property AbsHeight() As Double
 			Get
-				AbsHeight = If(Lines.Count = 0, -1, Extents.Top - Extents.Bottom)
+				Dim r As Rect3D = Extents
+				AbsHeight = If(Lines.Count = 0, -1, r.Top - r.Bottom)
 			End Get
 		End Property
 
