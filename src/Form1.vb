@@ -385,15 +385,15 @@ Partial Friend Class Form1
 				rc.Right = System.Drawing.Printing.PrinterUnitConvert.Convert(ev.MarginBounds.Width, System.Drawing.Printing.PrinterUnit.Display, System.Drawing.Printing.PrinterUnit.Display)
 				rc.Bottom = System.Drawing.Printing.PrinterUnitConvert.Convert(ev.MarginBounds.Height, System.Drawing.Printing.PrinterUnit.Display, System.Drawing.Printing.PrinterUnit.Display)
 
-				' Both axes are scaled by DpiY / 75. For example, a margin width of 650 at 600 dpi
-				' gives Right = 650 * 600 / 75 = 5200.
-				rc.Right = rc.Left + CInt((rc.Right - rc.Left) * ev.Graphics.DpiY / 75)
-				rc.Bottom = rc.Top + CInt((rc.Bottom - rc.Top) * ev.Graphics.DpiY / 75)
+				' Hundredths of an inch become device pixels: each axis is scaled by its dpi / 100.
+				' For example, a margin width of 650 at 600 dpi gives Right = 650 * 600 / 100 = 3900.
+				rc.Right = rc.Left + CInt((rc.Right - rc.Left) * ev.Graphics.DpiX / 100)
+				rc.Bottom = rc.Top + CInt((rc.Bottom - rc.Top) * ev.Graphics.DpiY / 100)
 
 				dxf.NullWidth = 0
 				If fW > 0 Then
-					' Height is derived from the width to keep the drawing's aspect. Width 5200,
-					' fH 200 and fW 400 give Bottom 2600. The fW > 0 check avoids dividing by
+					' Height is derived from the width to keep the drawing's aspect. Width 3900,
+					' fH 200 and fW 400 give Bottom 1950. The fW > 0 check avoids dividing by
 					' zero.
 					rc.Bottom = rc.Top + (rc.Right - rc.Left) * fH / fW
 				End If
