@@ -46,7 +46,7 @@ Partial Friend Class Form1
 	Friend WithEvents sbpCoords As System.Windows.Forms.StatusBarPanel
 	Friend WithEvents progressBar As System.Windows.Forms.ProgressBar
 	Friend WithEvents AxCADViewX1 As AxCADViewLib.AxCADViewX
-	Friend WithEvents mmiPtintBlackWhite As System.Windows.Forms.MenuItem
+	Friend WithEvents mmiPrintBlackWhite As System.Windows.Forms.MenuItem
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.  
 	'Do not modify it using the code editor.
@@ -61,7 +61,7 @@ Partial Friend Class Form1
 		Me.mmiClose = New System.Windows.Forms.MenuItem
 		Me.mmiSep0 = New System.Windows.Forms.MenuItem
 		Me.mmiPrint = New System.Windows.Forms.MenuItem
-		Me.mmiPtintBlackWhite = New System.Windows.Forms.MenuItem
+		Me.mmiPrintBlackWhite = New System.Windows.Forms.MenuItem
 		Me.mmiPrintPreview = New System.Windows.Forms.MenuItem
 		Me.mmiSep1 = New System.Windows.Forms.MenuItem
 		Me.mmiExit = New System.Windows.Forms.MenuItem
@@ -102,7 +102,7 @@ Partial Friend Class Form1
 		'mmFile
 		'
 		Me.mmFile.Index = 0
-		Me.mmFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mmiOpen, Me.mmiSaveAs, Me.mmiClose, Me.mmiSep0, Me.mmiPrint, Me.mmiPtintBlackWhite, Me.mmiPrintPreview, Me.mmiSep1, Me.mmiExit})
+		Me.mmFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mmiOpen, Me.mmiSaveAs, Me.mmiClose, Me.mmiSep0, Me.mmiPrint, Me.mmiPrintBlackWhite, Me.mmiPrintPreview, Me.mmiSep1, Me.mmiExit})
 		Me.mmFile.Text = "File"
 		'
 		'mmiOpen
@@ -130,10 +130,10 @@ Partial Friend Class Form1
 		Me.mmiPrint.Index = 4
 		Me.mmiPrint.Text = "Print"
 		'
-		'mmiPtintBlackWhite
+		'mmiPrintBlackWhite
 		'
-		Me.mmiPtintBlackWhite.Index = 5
-		Me.mmiPtintBlackWhite.Text = "Print Black and White"
+		Me.mmiPrintBlackWhite.Index = 5
+		Me.mmiPrintBlackWhite.Text = "Print Black and White"
 		'
 		'mmiPrintPreview
 		'

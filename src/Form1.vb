@@ -73,7 +73,7 @@ Partial Friend Class Form1
 		mmiRotClock.Enabled = IsVector
 		mmiRotCounterClock.Enabled = IsVector
 		mmiShowLayers.Enabled = IsVector
-		mmiPtintBlackWhite.Enabled = IsVector
+		mmiPrintBlackWhite.Enabled = IsVector
 		
 		' Activated always ends by re-applying the layout.
 		Form1_Resize(Me, New System.EventArgs())
@@ -338,7 +338,7 @@ Partial Friend Class Form1
 		progressBar.Visible = False
 	End Sub
 	
-	Private Sub mmiPtintBlackWhite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mmiPtintBlackWhite.Click
+	Private Sub mmiPrintBlackWhite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mmiPrintBlackWhite.Click
 		Dim mDoc As New System.Drawing.Printing.PrintDocument
 
 		Try

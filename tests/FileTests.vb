@@ -1,5 +1,5 @@
 Public Class FileTests
-	Private Shared ReadOnly FileMenus As Func(Of Form1, MenuItem()) = Function(f) {f.mmiSaveAs, f.mmiClose, f.mmiPrint, f.mmiPtintBlackWhite, f.mmiPrintPreview, f.mmiZoomIn, f.mmiZoomOut, f.mmiPrevScale, f.mmiFit, f.mmiWithoutBorder, f.mmiRotClock, f.mmiRotCounterClock, f.mmiShowLayers}
+	Private Shared ReadOnly FileMenus As Func(Of Form1, MenuItem()) = Function(f) {f.mmiSaveAs, f.mmiClose, f.mmiPrint, f.mmiPrintBlackWhite, f.mmiPrintPreview, f.mmiZoomIn, f.mmiZoomOut, f.mmiPrevScale, f.mmiFit, f.mmiWithoutBorder, f.mmiRotClock, f.mmiRotCounterClock, f.mmiShowLayers}
 
 	<Theory>
 	<InlineData(1, "millimeters")>
@@ -20,7 +20,7 @@ Public Class FileTests
 			f.AxCADViewX1.LoadFile(PictureFile())
 			Raise(f, GetType(Form), "OnActivated", EventArgs.Empty)
 			Assert.All({f.mmiClose, f.mmiPrint, f.mmiPrintPreview, f.mmiZoomIn, f.mmiZoomOut, f.mmiPrevScale, f.mmiFit}, Sub(item) Assert.True(item.Enabled, item.Text))
-			Assert.All({f.mmiSaveAs, f.mmiRotClock, f.mmiRotCounterClock, f.mmiWithoutBorder, f.mmiShowLayers, f.mmiPtintBlackWhite}, Sub(item) Assert.False(item.Enabled, item.Text))
+			Assert.All({f.mmiSaveAs, f.mmiRotClock, f.mmiRotCounterClock, f.mmiWithoutBorder, f.mmiShowLayers, f.mmiPrintBlackWhite}, Sub(item) Assert.False(item.Enabled, item.Text))
 		End Using
 	End Sub
 
@@ -73,9 +73,9 @@ Public Class FileTests
 		Using f As Form1 = ShownForm()
 			Dim before As Integer = PrintedPages()
 			f.AxCADViewX1.LoadFile(PictureFile())
-			Assert.Null(CloseDialog(Sub() f.mmiPtintBlackWhite.PerformClick()))
+			Assert.Null(CloseDialog(Sub() f.mmiPrintBlackWhite.PerformClick()))
 			f.AxCADViewX1.LoadFile(DrawingFile(1))
-			Assert.Null(CloseDialog(Sub() f.mmiPtintBlackWhite.PerformClick()))
+			Assert.Null(CloseDialog(Sub() f.mmiPrintBlackWhite.PerformClick()))
 			Assert.Equal(before + 1, PrintedPages())
 		End Using
 	End Sub

@@ -4,7 +4,7 @@ Public Class StartTests
 		Using f As Form1 = ShownForm()
 			Assert.Equal(f.AxCADViewX1.CtlProductName & " " & f.AxCADViewX1.CtlProductVersion & " demo for VB.NET", f.Text)
 			Raise(f, GetType(Form), "OnActivated", EventArgs.Empty)
-			For Each item As MenuItem In {f.mmiSaveAs, f.mmiClose, f.mmiPrint, f.mmiPtintBlackWhite, f.mmiPrintPreview, f.mmiZoomIn, f.mmiZoomOut, f.mmiPrevScale, f.mmiFit, f.mmiWithoutBorder, f.mmiRotClock, f.mmiRotCounterClock, f.mmiShowLayers}
+			For Each item As MenuItem In {f.mmiSaveAs, f.mmiClose, f.mmiPrint, f.mmiPrintBlackWhite, f.mmiPrintPreview, f.mmiZoomIn, f.mmiZoomOut, f.mmiPrevScale, f.mmiFit, f.mmiWithoutBorder, f.mmiRotClock, f.mmiRotCounterClock, f.mmiShowLayers}
 				Assert.False(item.Enabled, item.Text)
 			Next
 		End Using
