@@ -54,9 +54,9 @@ Partial Friend Class Form1
 		Dim IsVector As Boolean
         ' A raster image is non-empty but not vector. It gets the close, print and zoom commands,
         ' while Save as, rotation, border, layers and black-and-white print stay disabled.
-        IsVector = CBool(AxCADViewX1.IsVectGraphic())
+        IsVector = AxCADViewX1.IsVectGraphic()
 		Dim IsNEmpty As Boolean
-        IsNEmpty = CBool(Not CBool(AxCADViewX1.Empty))
+        IsNEmpty = Not AxCADViewX1.Empty
 		'enable menu commands for vector and raster graphic
 		mmiSaveAs.Enabled = IsVector
 		mmiClose.Enabled = IsNEmpty
@@ -81,11 +81,11 @@ Partial Friend Class Form1
 	
 	Private Sub Form1_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
 		
-		AxCADViewX1.Width = CInt(Me.Width - 10)
+		AxCADViewX1.Width = Me.Width - 10
         ' Height changes only when the space left is positive, otherwise the previous height
         ' stays. For example, Height 530, status bar 22 and Top 2 give 530 - 66 - 2 - 10 = 452.
         If Me.Height - 3 * statusBar.Height - AxCADViewX1.Top > 0 Then
-            AxCADViewX1.Height = CInt(Me.Height - 3 * statusBar.Height - AxCADViewX1.Top - 10)
+            AxCADViewX1.Height = Me.Height - 3 * statusBar.Height - AxCADViewX1.Top - 10
         End If
 		' The progress bar is placed over the status bar at the same top and width.
 		progressBar.Top = statusBar.Top
@@ -382,8 +382,8 @@ Partial Friend Class Form1
 				rc.Left = 0
 				rc.Top = 0
 
-				rc.Right = System.Drawing.Printing.PrinterUnitConvert.Convert(ev.MarginBounds.Width, System.Drawing.Printing.PrinterUnit.Display, System.Drawing.Printing.PrinterUnit.Display)
-				rc.Bottom = System.Drawing.Printing.PrinterUnitConvert.Convert(ev.MarginBounds.Height, System.Drawing.Printing.PrinterUnit.Display, System.Drawing.Printing.PrinterUnit.Display)
+				rc.Right = ev.MarginBounds.Width
+				rc.Bottom = ev.MarginBounds.Height
 
 				' Hundredths of an inch become device pixels: each axis is scaled by its dpi / 100.
 				' For example, a margin width of 650 at 600 dpi gives Right = 650 * 600 / 100 = 3900.
