@@ -271,31 +271,19 @@ Partial Friend Class Form1
 
 	Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
 		
-		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-		KeyAscii = 0
-		If KeyAscii = 0 Then
-			eventArgs.Handled = True
-		End If
+		eventArgs.Handled = True
 		
 	End Sub
 	
 	Private Sub Text2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
 		
-		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-		KeyAscii = 0
-		If KeyAscii = 0 Then
-			eventArgs.Handled = True
-		End If
+		eventArgs.Handled = True
 		
 	End Sub
 	
 	Private Sub Text3_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
 		
-		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-		KeyAscii = 0
-		If KeyAscii = 0 Then
-			eventArgs.Handled = True
-		End If
+		eventArgs.Handled = True
 		
 	End Sub
 	Private Sub CADViewX1_OnMouseMove(ByVal sender As System.Object, ByVal e As AxCADViewLib.ICADViewXEvents_OnMouseMoveEvent) Handles AxCADViewX1.OnMouseMove
