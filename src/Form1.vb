@@ -307,7 +307,7 @@ Partial Friend Class Form1
 	Private Sub CADViewX1_OnAfterLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxCADViewX1.OnAfterLoad
 		
 		' The bar is filled and then hidden whether or not the loaded file is vector.
-		progressBar.Value = 100
+		progressBar.Value = progressBar.Maximum
 		
 		If AxCADViewX1.IsVectGraphic() Then
 			sbpFileName.Text = AxCADViewX1.FileName
